@@ -8,13 +8,14 @@ Public Class Form1
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' DownloadFile does not overwrite by default and throws if the target exists, so any
         ' earlier copy is deleted first.
-        If File.Exists("C:\Users\" & Environment.UserName & "\AppData\Local\NanoProtect\temp\ver.txt") Then
-            File.Delete("C:\Users\" & Environment.UserName & "\AppData\Local\NanoProtect\temp\ver.txt")
-            My.Computer.Network.DownloadFile("https://updates.example/app/ver.txt", "C:\Users\" & Environment.UserName & "\AppData\Local\NanoProtect\temp\ver.txt")
+        Dim updateUrl As String = If(Environment.GetEnvironmentVariable("NANOPROTECT_UPDATE_URL"), "https://updates.example/app/ver.txt")
+        If File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NanoProtect\temp\ver.txt") Then
+            File.Delete(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NanoProtect\temp\ver.txt")
+            My.Computer.Network.DownloadFile(updateUrl, Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NanoProtect\temp\ver.txt")
         Else
-            My.Computer.Network.DownloadFile("https://updates.example/app/ver.txt", "C:\Users\" & Environment.UserName & "\AppData\Local\NanoProtect\temp\ver.txt")
+            My.Computer.Network.DownloadFile(updateUrl, Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NanoProtect\temp\ver.txt")
         End If
-        Dim filePath As String = "C:\Users\" & Environment.UserName & "\AppData\Local\NanoProtect\temp\ver.txt"
+        Dim filePath As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NanoProtect\temp\ver.txt"
         Dim fileContent As String = File.ReadAllText(filePath)
         ' Keeps digits only, so "1.0.0" becomes "100", the same form myver holds.
         Dim numbers As String = New String(fileContent.Where(Function(c) Char.IsDigit(c)).ToArray())
@@ -31,29 +32,29 @@ Public Class Form1
     End Sub
 
     Private Sub Form1_Close(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
-        If File.Exists("C:\Users\" & Environment.UserName & "\AppData\Local\NanoProtect\temp\ver.txt") Then
-            Kill("C:\Users\" & Environment.UserName & "\AppData\Local\NanoProtect\temp\ver.txt")
+        If File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NanoProtect\temp\ver.txt") Then
+            Kill(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NanoProtect\temp\ver.txt")
             ' Directory.Delete without recursion needs an empty folder, so ver.txt is removed
             ' first.
-            Directory.Delete("C:\Users\" & Environment.UserName & "\AppData\Local\NanoProtect\temp")
+            Directory.Delete(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NanoProtect\temp")
         End If
     End Sub
 
     Private Sub Form1_Closed(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         ' FormClosing and FormClosed both run this. After the first pass the file is gone, so the
         ' check skips the second.
-        If File.Exists("C:\Users\" & Environment.UserName & "\AppData\Local\NanoProtect\temp\ver.txt") Then
-            Kill("C:\Users\" & Environment.UserName & "\AppData\Local\NanoProtect\temp\ver.txt")
-            Directory.Delete("C:\Users\" & Environment.UserName & "\AppData\Local\NanoProtect\temp")
+        If File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NanoProtect\temp\ver.txt") Then
+            Kill(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NanoProtect\temp\ver.txt")
+            Directory.Delete(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NanoProtect\temp")
         End If
     End Sub
 
     Private Sub FlatClose1_Click(sender As Object, e As EventArgs) Handles FlatClose1.Click
-        If File.Exists("C:\Users\" & Environment.UserName & "\AppData\Local\NanoProtect\temp\ver.txt") Then
-            Kill("C:\Users\" & Environment.UserName & "\AppData\Local\NanoProtect\temp\ver.txt")
-            Directory.Delete("C:\Users\" & Environment.UserName & "\AppData\Local\NanoProtect\temp")
+        If File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NanoProtect\temp\ver.txt") Then
+            Kill(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NanoProtect\temp\ver.txt")
+            Directory.Delete(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NanoProtect\temp")
             ' The parent folder is removed too, which works only once it is empty.
-            Directory.Delete("C:\Users\" & Environment.UserName & "\AppData\Local\NanoProtect")
+            Directory.Delete(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NanoProtect")
         End If
     End Sub
 
