@@ -9,12 +9,17 @@ Public Class Form1
         ' DownloadFile does not overwrite by default and throws if the target exists, so any
         ' earlier copy is deleted first.
         Dim updateUrl As String = If(Environment.GetEnvironmentVariable("NANOPROTECT_UPDATE_URL"), "https://updates.example/app/ver.txt")
-        If File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NanoProtect\temp\ver.txt") Then
-            File.Delete(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NanoProtect\temp\ver.txt")
-            My.Computer.Network.DownloadFile(updateUrl, Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NanoProtect\temp\ver.txt")
-        Else
-            My.Computer.Network.DownloadFile(updateUrl, Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NanoProtect\temp\ver.txt")
-        End If
+        Try
+            If File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NanoProtect\temp\ver.txt") Then
+                File.Delete(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NanoProtect\temp\ver.txt")
+                My.Computer.Network.DownloadFile(updateUrl, Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NanoProtect\temp\ver.txt")
+            Else
+                My.Computer.Network.DownloadFile(updateUrl, Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NanoProtect\temp\ver.txt")
+            End If
+        Catch ex As Net.WebException
+            ' Without the version file there is nothing to compare, so the window opens as it is.
+            Return
+        End Try
         Dim filePath As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NanoProtect\temp\ver.txt"
         Dim fileContent As String = File.ReadAllText(filePath)
         ' Keeps digits only, so "1.0.0" becomes "100", the same form myver holds.
@@ -83,21 +88,21 @@ Public Class Form1
         openFileDialog.RestoreDirectory = True
 
         If openFileDialog.ShowDialog() = DialogResult.OK Then
-            Dim md5 As MD5 = MD5.Create()
+            Dim hash As Byte()
             Dim fileName As String = openFileDialog.FileName
-            Dim stream As FileStream = File.OpenRead(fileName)
-            Dim hash As Byte() = md5.ComputeHash(stream)
-            stream.Close()
+            Using md5 As MD5 = MD5.Create(), stream As FileStream = File.OpenRead(fileName)
+                hash = md5.ComputeHash(stream)
+            End Using
 
             ' Bytes 0xD4,0x1D give "D4-1D", then "d41d". An MD5 hash yields 32 characters.
             Dim hashHex As String = BitConverter.ToString(hash).Replace("-", "").ToLower()
             signaturefile.Text = hashHex
 
-            ' This path is relative, so it is resolved against the current working directory.
-            Dim fileRef As String = ".\\md5\\md5.txt"
+            ' The list ships in the program folder, whatever the working directory.
+            Dim fileRef As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "md5", "md5.txt")
             Dim isMatch As Boolean = False
 
-            ' Without the list, isMatch stays False and the file is reported as not infected.
+            ' Without the list no check is made, so no verdict is given.
             If File.Exists(fileRef) Then
                 Dim refHashes As String() = File.ReadAllLines(fileRef)
 
@@ -110,6 +115,7 @@ Public Class Form1
                 Next
             Else
                 MsgBox("Le fichier de référence n'a pas été trouvé.")
+                Return
             End If
 
             If isMatch Then

@@ -12,6 +12,8 @@ Public Class Form1Tests
     Private ReadOnly _appFolder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "NanoProtect")
     Private ReadOnly _work As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
     Private ReadOnly _startFolder As String = Environment.CurrentDirectory
+    Private ReadOnly _list As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "md5")
+    Private ReadOnly _listAway As String = Path.Combine(_work, "list away")
     Private ReadOnly _messages As New List(Of String)
     Private _fileToChoose As String
     Private WithEvents _answer As New Timer With {.Interval = 100, .Enabled = True}
@@ -23,14 +25,15 @@ Public Class Form1Tests
     Public Sub Dispose() Implements IDisposable.Dispose
         _answer.Dispose()
         Environment.CurrentDirectory = _startFolder
+        If Directory.Exists(_listAway) Then Directory.Move(_listAway, _list)
         Directory.Delete(_work, True)
         If Directory.Exists(_appFolder) Then Directory.Delete(_appFolder, True)
     End Sub
 
-    ''' <summary>Shows a Form1 whose update check finds the given version.</summary>
+    ''' <summary>Shows a Form1 whose update check finds the given version, or fails without one.</summary>
     Private Function Start(version As String) As Form1
         Dim verFile As String = Path.Combine(_work, "ver.txt")
-        File.WriteAllText(verFile, version)
+        If version IsNot Nothing Then File.WriteAllText(verFile, version)
         Environment.SetEnvironmentVariable("NANOPROTECT_UPDATE_URL", New Uri(verFile).AbsoluteUri)
         Dim form As New Form1()
         form.Show()
@@ -103,12 +106,14 @@ Public Class Form1Tests
         form.Close()
     End Sub
 
-    <Fact>
-    Public Sub TheSameVersionShowsTheWindowWithoutAMessage()
-        Dim form As Form1 = Start("1.0.0")
+    <Theory>
+    <InlineData("1.0.0", "100")>
+    <InlineData(Nothing, "")>
+    Public Sub TheSameVersionOrAFailedCheckShowsTheWindowWithoutAMessage(version As String, found As String)
+        Dim form As Form1 = Start(version)
         Assert.Empty(_messages)
         Assert.True(form.Visible)
-        Assert.Equal("100", Find(form, "ver").Text)
+        Assert.Equal(found, Find(form, "ver").Text)
         form.Close()
     End Sub
 
@@ -131,10 +136,11 @@ Public Class Form1Tests
     <InlineData("X5O!P%@AP[4\PZX54(P^)7CC)7}$EICAR-STANDARD-ANTIVIRUS-TEST-FILE!$H+H*", "44d88612fea8a8f36de82e1278abb02f", True,
                 "Le fichier est infecté.")>
     <InlineData("clean", "123402c04dcfb6625f688f771a5fc05d", True, "Le fichier n'est pas infecté.")>
-    <InlineData("clean", "123402c04dcfb6625f688f771a5fc05d", False, "Le fichier de référence n'a pas été trouvé.|Le fichier n'est pas infecté.")>
+    <InlineData("clean", "123402c04dcfb6625f688f771a5fc05d", False, "Le fichier de référence n'a pas été trouvé.")>
     Public Sub VerifierShowsTheHashAndLooksItUpInTheShippedList(content As String, hash As String, withList As Boolean, messages As String)
-        ' The list is read from the working folder: the build output holds the shipped one.
-        Environment.CurrentDirectory = If(withList, AppDomain.CurrentDomain.BaseDirectory, _work)
+        ' The list is read from the program folder, here the build output, whatever the working folder.
+        Environment.CurrentDirectory = _work
+        If Not withList Then Directory.Move(_list, _listAway)
         _fileToChoose = Path.Combine(_work, "chosen.bin")
         File.WriteAllText(_fileToChoose, content)
         Dim form As Form1 = Start("1.0.0")
