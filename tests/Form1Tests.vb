@@ -10,7 +10,9 @@ Public Class Form1Tests
     Implements IDisposable
 
     Private ReadOnly _appFolder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "NanoProtect")
-    Private ReadOnly _work As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+    ' The same folder for every test: Mono's file dialog opens in the last folder used, and when that
+    ' is gone, in a Desktop folder that need not exist.
+    Private ReadOnly _work As String = Path.Combine(Path.GetTempPath(), "NanoProtect.Tests")
     Private ReadOnly _startFolder As String = Environment.CurrentDirectory
     Private ReadOnly _list As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "md5")
     Private ReadOnly _listAway As String = Path.Combine(_work, "list away")
