@@ -36,7 +36,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub Form1_Close(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
+    Private Sub Form1_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
         If File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NanoProtect\temp\ver.txt") Then
             Kill(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NanoProtect\temp\ver.txt")
             ' Directory.Delete without recursion needs an empty folder, so ver.txt is removed
@@ -45,7 +45,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub Form1_Closed(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         ' FormClosing and FormClosed both run this. After the first pass the file is gone, so the
         ' check skips the second.
         If File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NanoProtect\temp\ver.txt") Then
