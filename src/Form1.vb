@@ -66,7 +66,7 @@ Public Class Form1
     ''' <summary>
     ''' Compares the 128-character hex SHA-512 digest, ignoring case.
     ''' </summary>
-    Private Function VerifyFileSHA5(ByVal filePath As String, ByVal shaHashValue As String) As Boolean
+    Private Function VerifyFileSHA512(ByVal filePath As String, ByVal shaHashValue As String) As Boolean
         Using sha As SHA512 = SHA512.Create()
             Using stream As FileStream = File.OpenRead(filePath)
                 Dim hash() As Byte = sha.ComputeHash(stream)
