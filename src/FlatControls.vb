@@ -166,11 +166,11 @@ Public Class FlatStickyButton
     Protected Overrides Function Shape() As Drawing2D.GraphicsPath
         If Not Rounded Then Return MyBase.Shape()
         Dim path As New Drawing2D.GraphicsPath()
-        Dim d As Integer = 10
-        path.AddArc(0, 0, d, d, 180, 90)
-        path.AddArc(Width - d - 1, 0, d, d, 270, 90)
-        path.AddArc(Width - d - 1, Height - d - 1, d, d, 0, 90)
-        path.AddArc(0, Height - d - 1, d, d, 90, 90)
+        Dim diameter As Integer = 10
+        path.AddArc(0, 0, diameter, diameter, 180, 90)
+        path.AddArc(Width - diameter - 1, 0, diameter, diameter, 270, 90)
+        path.AddArc(Width - diameter - 1, Height - diameter - 1, diameter, diameter, 0, 90)
+        path.AddArc(0, Height - diameter - 1, diameter, diameter, 90, 90)
         path.CloseFigure()
         Return path
     End Function
