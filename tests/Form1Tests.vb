@@ -10,8 +10,6 @@ Public Class Form1Tests
     Implements IDisposable
 
     Private ReadOnly _appFolder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "NanoProtect")
-    ' The same folder for every test: Mono's file dialog opens in the last folder used, and when that
-    ' is gone, in a Desktop folder that need not exist.
     Private ReadOnly _work As String = Path.Combine(Path.GetTempPath(), "NanoProtect.Tests")
     Private ReadOnly _startFolder As String = Environment.CurrentDirectory
     Private ReadOnly _list As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "md5")
@@ -68,10 +66,15 @@ Public Class Form1Tests
             If text IsNot Nothing Then
                 _messages.Add(CStr(text.GetValue(open)))
                 open.Close()
+            ElseIf openButton IsNot Nothing AndAlso _fileToChoose Is Nothing Then
+                ' Answered once already: closing it cancels, so the test fails rather than waits.
+                open.Close()
             ElseIf openButton IsNot Nothing Then
                 Dim label As Label = Descendants(open).OfType(Of Label)().Single(Function(l) l.Text = "File name:")
                 Descendants(open).OfType(Of ComboBox)().OrderBy(Function(c) Math.Abs(c.Top - label.Top)).First().Text = _fileToChoose
-                openButton.PerformClick()
+                _fileToChoose = Nothing
+                ' Clicked after this tick, which must end for the timer to answer what the click shows.
+                open.BeginInvoke(New Action(AddressOf openButton.PerformClick))
             End If
         Next
     End Sub
@@ -143,6 +146,9 @@ Public Class Form1Tests
         ' The list is read from the program folder, here the build output, whatever the working folder.
         Environment.CurrentDirectory = _work
         If Not withList Then Directory.Move(_list, _listAway)
+        ' Mono's file dialog opens where it was last left, kept in ~/.mono/mwf_config; a Desktop:// left
+        ' there fails on a machine with no ~/Desktop, so the dialog starts in the work folder.
+        GetType(Form).Assembly.GetType("System.Windows.Forms.MWFConfig").GetMethod("SetValue").Invoke(Nothing, {"FileDialog", "LastFolder", _work})
         _fileToChoose = Path.Combine(_work, "chosen.bin")
         File.WriteAllText(_fileToChoose, content)
         Dim form As Form1 = Start("1.0.0")
